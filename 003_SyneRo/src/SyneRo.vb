@@ -16,6 +16,7 @@ Public Class SyneRo
         Dim strPath As String = ""
         strMsg = ""
         Try
+            UpdateSpecialFile()
             '取檔案版本
             Gp1.Text = "本機資訊 V" & CommonModule.gstrVar
 
@@ -332,8 +333,8 @@ Public Class SyneRo
                 CommonModule.gstrIP = ""
                 ws.Url = strSysUrl
 
-                ' CInt throws on a non-numeric gstrVar. The inner Catch then reports no update.
-                strResult = ws.LyCheckSoftVar("8500", CommonModule.gstrCompID, CInt(CommonModule.gstrVar), CStr(CommonModule.gintSoftKind), Nothing)
+                ' The soft kind and the version go in the order LyCheckSoftVar declares them.
+                strResult = ws.LyCheckSoftVar("8500", CommonModule.gstrCompID, CommonModule.gintSoftKind, CommonModule.gstrVar, Nothing)
                 If strResult <> "-4" Then
                     blnResult = False
                 End If

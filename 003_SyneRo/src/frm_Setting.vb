@@ -40,7 +40,7 @@ Public Class frm_Setting
                 Exit Sub
             End If
 
-            blnFlag = RalraRel(txt_SysUrl.Text, txt_UpID.Text, txt_Sec.Text, txt_compid.Text.Trim, strResult, False)
+            blnFlag = LyRefreshIP(txt_SysUrl.Text, txt_UpID.Text, txt_Sec.Text, txt_compid.Text.Trim, strResult, False)
             ' Globals and the settings file change only after the server accepts the entries;
             ' otherwise its message is shown.
             If blnFlag Then

@@ -1,0 +1,76 @@
+''' <summary>
+''' Stand-in for the Windows service control manager, which Linux does not have (Mono's own
+''' ServiceController throws NotImplementedException there). SyneRo and ZenbeMex reference it in
+''' place of System.ServiceProcess. The service named N is N.exe in the calling program's folder,
+''' hosted by Mono's mono-service with the lock file N.lock in that folder, as the README starts it.
+''' </summary>
+Namespace System.ServiceProcess
+
+    Public Enum ServiceControllerStatus
+        Stopped = 1
+        StartPending = 2
+        StopPending = 3
+        Running = 4
+        ContinuePending = 5
+        PausePending = 6
+        Paused = 7
+    End Enum
+
+    Public Class ServiceController
+        Private ReadOnly mstrName As String
+        Private ReadOnly mstrFolder As String = AppDomain.CurrentDomain.BaseDirectory
+
+        Public Sub New(ByVal name As String)
+            mstrName = name
+        End Sub
+
+        Private ReadOnly Property LockFile As String
+            Get
+                Return Path.Combine(mstrFolder, mstrName & ".lock")
+            End Get
+        End Property
+
+        ''' <summary>The process named in the lock file while it lives, else Nothing.</summary>
+        Private Function Host() As Process
+            Try
+                Dim lobjProcess As Process = Process.GetProcessById(CInt(File.ReadAllText(LockFile).Trim()))
+                If Not lobjProcess.HasExited Then Return lobjProcess
+            Catch ex As Exception
+            End Try
+            Return Nothing
+        End Function
+
+        Public ReadOnly Property Status As ServiceControllerStatus
+            Get
+                Return If(Host() Is Nothing, ServiceControllerStatus.Stopped, ServiceControllerStatus.Running)
+            End Get
+        End Property
+
+        ''' <summary>Starts the service and returns at once; the callers poll Status.</summary>
+        Public Sub Start()
+            Process.Start(New ProcessStartInfo("mono-service", String.Format("-l:""{0}"" -d:""{1}"" {2}.exe", LockFile, mstrFolder, mstrName)) With {.UseShellExecute = False})
+        End Sub
+
+        ''' <summary>mono-service runs OnStop on SIGTERM; this returns once the service has ended.</summary>
+        Public Sub [Stop]()
+            Dim lobjHost As Process = Host()
+            If lobjHost Is Nothing Then Throw New InvalidOperationException(mstrName & " is not running.")
+            Signal(lobjHost, "TERM")
+            For i As Integer = 1 To 300
+                If Host() Is Nothing Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+        End Sub
+
+        ''' <summary>mono-service resumes a paused service on SIGUSR2.</summary>
+        Public Sub [Continue]()
+            Dim lobjHost As Process = Host()
+            If lobjHost Is Nothing Then Throw New InvalidOperationException(mstrName & " is not running.")
+            Signal(lobjHost, "USR2")
+        End Sub
+
+        Private Shared Sub Signal(ByVal objHost As Process, ByVal strSignal As String)
+            Process.Start(New ProcessStartInfo("kill", "-" & strSignal & " " & objHost.Id) With {.UseShellExecute = False}).WaitForExit()
+        End Sub
+    End Class
+End Namespace
