@@ -1,5 +1,20 @@
 Public Class ZenbeMex
 
+    ''' <summary>
+    ''' The command line: the calling program ("SyneRo.exe", or empty from the service), the web
+    ''' service URL and the company ID, joined by Chr(1).
+    ''' </summary>
+    Private mstrCommand() As String = (Command() & Chr(1) & Chr(1)).Split(Chr(1))
+    Private mstrArgs As String = mstrCommand(0)
+    Private mstrUrl As String = mstrCommand(1)
+    Private mstrCompID As String = mstrCommand(2)
+    Private mobjService As System.ServiceProcess.ServiceController
+    Private mintServiceStatus As Integer
+    Private mintStopTime As Integer
+    Private mintRetVal As Integer
+    Private mblnSpecial As Boolean
+    Private mdtAllData As DataTable
+
     Private Sub LyClientUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim strError As String = ""
@@ -192,6 +207,27 @@ Public Class ZenbeMex
             System.Windows.Forms.MessageBox.Show(strError, "", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Asks the web service for the update files and keeps their table in mdtAllData. Returns ""
+    ''' on success, "-1" when the server has no files, else the error; mintRetVal is then -1.
+    ''' </summary>
+    Private Function LyGetUpdateData() As String
+        Dim lobjWS As New localhost.WebService
+        Dim ldsData As DataSet = Nothing
+        Dim lstrResult As String
+        mintRetVal = -1
+        Try
+            lobjWS.Url = mstrUrl
+            lstrResult = lobjWS.LyGetUpdateFile("8500", mstrCompID, 1, ldsData)
+            If lstrResult <> "0" Then Return lstrResult
+            mdtAllData = ldsData.Tables(0)
+            mintRetVal = 0
+            Return ""
+        Catch ex As Exception
+            Return ex.Message
+        End Try
+    End Function
 
     Private Function CheckDrasarex() As Boolean
         Dim p As System.Diagnostics.Process
