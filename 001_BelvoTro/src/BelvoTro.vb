@@ -128,6 +128,7 @@ Public Class BelvoTro
         Dim lblnFind As Boolean
         Dim lobjProcess As Process
         Try
+            Call UpdateSpecialFile()
             lstrPath = My.Application.Info.DirectoryPath
 
             ' Ensures the status and setting paths join with a single backslash.
