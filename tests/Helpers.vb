@@ -48,6 +48,10 @@ Public Module Helpers
         File.WriteAllText(Path.Combine(Folder, "Setting.ref"), String.Format("[Setting]{4}SysUrl={0}{4}UpDateID={1}{4}UpDateSec={2}{4}CompanyID={3}{4}", strUrl, strID, strMinutes, strCompany, vbLf))
     End Sub
 
+    Public Sub WriteResult(ByVal strMsg As String, Optional ByVal strError As String = "0", Optional ByVal strIP As String = "127.0.0.1", Optional ByVal strTime As String = "12/15/2026 10:00:00")
+        File.WriteAllText(Path.Combine(Folder, "ReadResult.ref"), String.Format("[Message]{4}Msg={0}{4}Error={1}{4}UpdateTime={2}{4}IPAddress={3}{4}", strMsg, strError, strTime, strIP, vbLf))
+    End Sub
+
     ''' <summary>A key's value in one of the .ref files of the folder, "" when missing.</summary>
     Public Function ReadKey(ByVal strFile As String, ByVal strKey As String) As String
         Dim lstrPath As String = Path.Combine(Folder, strFile)
