@@ -136,4 +136,8 @@ Public Module Helpers
     Public Function Field(ByVal objOwner As Object, ByVal strName As String, Optional ByVal objType As Type = Nothing) As Object
         Return If(objType, objOwner.GetType()).GetField(strName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(objOwner)
     End Function
+
+    Public Sub SetField(ByVal objOwner As Object, ByVal strName As String, ByVal objValue As Object)
+        objOwner.GetType().GetField(strName, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(objOwner, objValue)
+    End Sub
 End Module
