@@ -48,6 +48,8 @@ Namespace System.ServiceProcess
 
         ''' <summary>Starts the service and returns at once; the callers poll Status.</summary>
         Public Sub Start()
+            ' mono-service does not start while the lock file of an ended host is left.
+            If Host() Is Nothing Then File.Delete(LockFile)
             Process.Start(New ProcessStartInfo("mono-service", String.Format("-l:""{0}"" -d:""{1}"" {2}.exe", LockFile, mstrFolder, mstrName)) With {.UseShellExecute = False})
         End Sub
 
