@@ -1,5 +1,3 @@
-Imports System.Configuration.Install
-
 <TestFixture()>
 Public Class BelvoTroTests
 

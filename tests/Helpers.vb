@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Starts two web service stand-ins for the whole run: Current (client version 2.0.0, update
 ''' files) and Newer (version 2.1.0, no update files), and stops what the tests left running.

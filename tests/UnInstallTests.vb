@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports System.Text
-
 <TestFixture()>
 Public Class UnInstallTests
     Private Const cntProduct As String = "12345678-1234-1234-1234-123456789ABC"
