@@ -46,11 +46,15 @@ Namespace System.ServiceProcess
             End Get
         End Property
 
-        ''' <summary>Starts the service and returns at once; the callers poll Status.</summary>
+        ''' <summary>
+        ''' Starts the service and returns once its host has written the lock file, as the service
+        ''' control manager returns with the service start pending; the callers poll Status.
+        ''' </summary>
         Public Sub Start()
             ' mono-service does not start while the lock file of an ended host is left.
             If Host() Is Nothing Then File.Delete(LockFile)
             Process.Start(New ProcessStartInfo("mono-service", String.Format("-l:""{0}"" -d:""{1}"" {2}.exe", LockFile, mstrFolder, mstrName)) With {.UseShellExecute = False})
+            Await(True)
         End Sub
 
         ''' <summary>mono-service runs OnStop on SIGTERM; this returns once the service has ended.</summary>
@@ -58,8 +62,13 @@ Namespace System.ServiceProcess
             Dim lobjHost As Process = Host()
             If lobjHost Is Nothing Then Throw New InvalidOperationException(mstrName & " is not running.")
             Signal(lobjHost, "TERM")
+            Await(False)
+        End Sub
+
+        ''' <summary>Waits up to 30 s until the host runs, or has ended.</summary>
+        Private Sub Await(ByVal blnRunning As Boolean)
             For i As Integer = 1 To 300
-                If Host() Is Nothing Then Exit For
+                If (Host() IsNot Nothing) = blnRunning Then Exit For
                 Threading.Thread.Sleep(100)
             Next
         End Sub
