@@ -59,9 +59,7 @@ Namespace System.ServiceProcess
 
         ''' <summary>mono-service runs OnStop on SIGTERM; this returns once the service has ended.</summary>
         Public Sub [Stop]()
-            Dim lobjHost As Process = Host()
-            If lobjHost Is Nothing Then Throw New InvalidOperationException(mstrName & " is not running.")
-            Signal(lobjHost, "TERM")
+            Signal("TERM")
             Await(False)
         End Sub
 
@@ -75,13 +73,14 @@ Namespace System.ServiceProcess
 
         ''' <summary>mono-service resumes a paused service on SIGUSR2.</summary>
         Public Sub [Continue]()
-            Dim lobjHost As Process = Host()
-            If lobjHost Is Nothing Then Throw New InvalidOperationException(mstrName & " is not running.")
-            Signal(lobjHost, "USR2")
+            Signal("USR2")
         End Sub
 
-        Private Shared Sub Signal(ByVal objHost As Process, ByVal strSignal As String)
-            Process.Start(New ProcessStartInfo("kill", "-" & strSignal & " " & objHost.Id) With {.UseShellExecute = False}).WaitForExit()
+        ''' <summary>Sends the signal to the running host; throws when the service is not running.</summary>
+        Private Sub Signal(ByVal strSignal As String)
+            Dim lobjHost As Process = Host()
+            If lobjHost Is Nothing Then Throw New InvalidOperationException(mstrName & " is not running.")
+            Process.Start(New ProcessStartInfo("kill", "-" & strSignal & " " & lobjHost.Id) With {.UseShellExecute = False}).WaitForExit()
         End Sub
     End Class
 End Namespace
