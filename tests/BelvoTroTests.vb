@@ -85,17 +85,19 @@ Public Class BelvoTroTests
     End Sub
 
     <Test()>
-    Public Sub NewerVersionOnTheServerStartsZenbeMexWithUrlAndCompany()
-        WriteSetting(Suite.Newer, "PC01")
-        Dim lobjService As New InProcess
+    Public Sub NewerVersionOnTheServerStartsZenbeMexWhichStopsTheServiceAndUpdates()
+        WriteSetting(Suite.NewerWithFiles, "PC01")
         Try
-            lobjService.Start()
-            Assert.IsFalse(lobjService.Timer.Enabled)
-            Assert.IsTrue(WaitFor(Function() Arguments("ZenbeMex").Count > 0), "ZenbeMex did not start")
-            Assert.AreEqual(Chr(1) & Suite.Newer & "WebService.asmx" & Chr(1) & "A000", Arguments("ZenbeMex").Values.Single())
+            Service().Start()
+            Assert.IsTrue(WaitFor(Function() File.Exists(Path.Combine(Folder, "lib/Update.txt")), 30), "no update written")
+            Assert.AreEqual(Chr(1) & Suite.NewerWithFiles & "/WebService.asmx" & Chr(1) & "A000", Arguments("ZenbeMex").Values.Single())
+            Assert.AreEqual("Stopped", Service().Status.ToString())
+            Assert.AreEqual("top file" & vbLf, File.ReadAllText(Path.Combine(Folder, "ReadMe.txt")))
         Finally
-            lobjService.Halt()
+            ' Its message box waits for an answer.
             Kill("ZenbeMex")
+            File.Delete(Path.Combine(Folder, "ReadMe.txt"))
+            File.Delete(Path.Combine(Folder, "lib/Update.txt"))
         End Try
     End Sub
 

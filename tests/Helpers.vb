@@ -1,11 +1,13 @@
 ''' <summary>
-''' Starts two web service stand-ins for the whole run: Current (client version 2.0.0, update
-''' files) and Newer (version 2.1.0, no update files), and stops what the tests left running.
+''' Starts three web service stand-ins for the whole run: Current (client version 2.0.0, update
+''' files), Newer (version 2.1.0, no update files) and NewerWithFiles (version 2.1.0, update files),
+''' and stops what the tests left running.
 ''' </summary>
 <SetUpFixture()>
 Public Class Suite
     Public Const Current As String = "http://127.0.0.1:8731/BPM"
     Public Const Newer As String = "http://127.0.0.1:8732/BPM/"
+    Public Const NewerWithFiles As String = "http://127.0.0.1:8733/BPM"
     Private mobjServers As New List(Of Process)
 
     <OneTimeSetUp()>
@@ -13,6 +15,7 @@ Public Class Suite
         Environment.CurrentDirectory = Folder
         mobjServers.Add(StartServer(8731, "current.data"))
         mobjServers.Add(StartServer(8732, "newer.data"))
+        mobjServers.Add(StartServer(8733, "newerwithfiles.data"))
     End Sub
 
     <OneTimeTearDown()>

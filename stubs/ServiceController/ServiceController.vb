@@ -1,8 +1,10 @@
 ''' <summary>
 ''' Stand-in for the Windows service control manager, which Linux does not have (Mono's own
 ''' ServiceController throws NotImplementedException there). SyneRo and ZenbeMex reference it in
-''' place of System.ServiceProcess. The service named N is N.exe in the calling program's folder,
-''' hosted by Mono's mono-service with the lock file N.lock in that folder, as the README starts it.
+''' place of System.ServiceProcess. The service named N is N.exe in the current directory, hosted by
+''' Mono's mono-service with the lock file N.lock there, as the README starts it. The programs run in
+''' their folder, and mono-service's -d: makes it the service's; the application base does not serve:
+''' a program started by a Windows path (dir\ZenbeMex.exe, as BelvoTro starts it) gets the folder above.
 ''' </summary>
 Namespace System.ServiceProcess
 
@@ -18,7 +20,7 @@ Namespace System.ServiceProcess
 
     Public Class ServiceController
         Private ReadOnly mstrName As String
-        Private ReadOnly mstrFolder As String = AppDomain.CurrentDomain.BaseDirectory
+        Private ReadOnly mstrFolder As String = Directory.GetCurrentDirectory()
 
         Public Sub New(ByVal name As String)
             mstrName = name
