@@ -53,12 +53,22 @@ Public Class BelvoTroTests
     End Sub
 
     <Test()>
+    Public Sub StartWithAnIntervalThatIsNoNumberFails()
+        WriteSetting(Suite.Current, "PC01", "abc")
+        Service().Start()
+        Assert.IsTrue(WaitFor(Function() Service().Status.ToString() = "Stopped"), "still running")
+        Assert.IsFalse(File.Exists(Path.Combine(Folder, "ReadResult.ref")))
+    End Sub
+
+    <Test()>
     Public Sub ChangedSettingIsReadAndTheTimerRefreshesWithIt()
         WriteSetting(Suite.Current, "PC01")
         Dim lobjService As New InProcess
         lobjService.Start()
         Try
             Assert.AreEqual("IP位址更新成功！", ReadKey("ReadResult.ref", "Msg"))
+            ' GetSystemInfo's processor type of this machine (x86-64).
+            Assert.AreEqual("8664", Field(lobjService, "mstrMac", GetType(Global.BelvoTro.BelvoTro)))
             Assert.AreEqual(30 * 60 * 1000, lobjService.Timer.Interval)
             ' A disabled identifier and a refresh every 0.002 minutes (120 ms).
             WriteSetting(Suite.Current, "PC03", "0.002")

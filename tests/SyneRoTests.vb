@@ -41,6 +41,7 @@ Public Class SyneRoTests
         Assert.IsTrue(WaitFor(Function() lobjForm.txt_Service.Text = "已停止服務"), lobjForm.txt_Service.Text)
         Assert.AreEqual(Suite.Current, lobjForm.txt_SysUrl.Text)
         Assert.AreEqual("PC01", lobjForm.txt_UpID.Text)
+        Assert.AreEqual("8664", lobjForm.txt_Mac.Text)
         Assert.AreEqual(Environment.MachineName, lobjForm.txt_PCName.Text)
         Assert.AreEqual("127.0.0.1", lobjForm.txt_IPAddress.Text)
         Assert.AreEqual("12/15/2026 10:00:00", lobjForm.txt_UpdateTime.Text)

@@ -87,16 +87,16 @@ Public Class BelvoTro
 
 #Region "定義結構"
     Public Structure SYSTEM_INFO
-        Dim dwOemID As Integer
-        Dim wProcessorArchitecture As Integer
-        Dim wReserved As Integer
+        ' The first four bytes are these two WORDs, in a union with the DWORD dwOemID.
+        Dim wProcessorArchitecture As Int16
+        Dim wReserved As Int16
         Dim dwPageSize As Integer
-        Dim lpMinimumApplicationAddress As Integer
-        Dim lpMaximumApplicationAddress As Integer
-        Dim dwActiveProcessorMask As Integer
+        Dim lpMinimumApplicationAddress As IntPtr
+        Dim lpMaximumApplicationAddress As IntPtr
+        Dim dwActiveProcessorMask As IntPtr
         Dim dwNumberOrfProcessors As Integer
         Dim dwProcessorType As Integer
-        Dim dwAllocationGranularity As Int16
+        Dim dwAllocationGranularity As Integer
         Dim wProcessLevel As Int16
         Dim wProcessorRevision As Int16
     End Structure
@@ -159,8 +159,7 @@ Public Class BelvoTro
             mobjWatcher.EnableRaisingEvents = True
 
             ' UpDateSec is read as minutes: "30" gives 30 * 60 * 1000 = 1,800,000 ms. An empty or
-            ' non-numeric value throws here, and the catch then skips the handler, the timer start
-            ' and the first refresh.
+            ' non-numeric value throws here, and the service does not start.
             mobjTimer = New System.Timers.Timer(CDbl(mstrSec) * 60 * 1000)
             AddHandler mobjTimer.Elapsed, AddressOf Timer1_Tick
             mobjTimer.AutoReset = True
@@ -188,7 +187,8 @@ Public Class BelvoTro
                 End If
             End If
         Catch ex As Exception
-
+            ' The service host reports the failed start.
+            Throw
         End Try
     End Sub
 
@@ -246,10 +246,11 @@ Public Class BelvoTro
         Try
             Call ReadSetting()
             ' Stop and Start restart the countdown with the interval just read, so a change takes
-            ' effect from now.
+            ' effect from now. A timer stopped by a pause, a tick or an update stays stopped.
+            Dim lblnRunning As Boolean = mobjTimer.Enabled
             mobjTimer.Stop()
             mobjTimer.Interval = CDbl(mstrSec) * 60 * 1000
-            mobjTimer.Start()
+            If lblnRunning Then mobjTimer.Start()
         Catch ex As Exception
 
         End Try
@@ -401,10 +402,13 @@ Public Class BelvoTro
             If My.Computer.FileSystem.FileExists(lstrExe) Then
                 Dim objProcess As New Process
                 objProcess.StartInfo.FileName = lstrExe
+                ' The updater writes into its current directory.
+                objProcess.StartInfo.WorkingDirectory = My.Application.Info.DirectoryPath
                 ' Arguments are Chr(1) + "<SysUrl>/WebService.asmx" + Chr(1) + company ID, e.g.
                 ' with the default ID the tail is Chr(1) + "A000".
                 objProcess.StartInfo.Arguments = Chr(1) + lstrUrl + Chr(1) + mstrCompID
                 objProcess.Start()
+                objProcess.Dispose()
 
             End If
         Catch ex As Exception

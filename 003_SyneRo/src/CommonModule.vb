@@ -37,16 +37,16 @@ Module CommonModule
     Public gstrCompID As String = ""
 
     Public Structure SYSTEM_INFO
-        Dim dwOemID As Int32
-        Dim wProcessorArchitecture As Int32
-        Dim wReserved As Int32
+        ' The first four bytes are these two WORDs, in a union with the DWORD dwOemID.
+        Dim wProcessorArchitecture As Int16
+        Dim wReserved As Int16
         Dim dwPageSize As Int32
-        Dim lpMinimumApplicationAddress As Int32
-        Dim lpMaximumApplicationAddress As Int32
-        Dim dwActiveProcessorMask As Int32
+        Dim lpMinimumApplicationAddress As IntPtr
+        Dim lpMaximumApplicationAddress As IntPtr
+        Dim dwActiveProcessorMask As IntPtr
         Dim dwNumberOrfProcessors As Int32
         Dim dwProcessorType As Int32
-        Dim dwAllocationGranularity As Int16
+        Dim dwAllocationGranularity As Int32
         Dim wProcessLevel As Int16
         Dim wProcessorRevision As Int16
     End Structure

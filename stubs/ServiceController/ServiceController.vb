@@ -49,14 +49,14 @@ Namespace System.ServiceProcess
         End Property
 
         ''' <summary>
-        ''' Starts the service and returns once its host has written the lock file, as the service
-        ''' control manager returns with the service start pending; the callers poll Status.
+        ''' Starts the service and returns once its host has written the lock file, or has ended on a
+        ''' failed start, as the service control manager returns with the service start pending; the
+        ''' callers poll Status. The host stays in the foreground (--debug) so that its end is seen.
         ''' </summary>
         Public Sub Start()
             ' mono-service does not start while the lock file of an ended host is left.
             If Host() Is Nothing Then File.Delete(LockFile)
-            Process.Start(New ProcessStartInfo("mono-service", String.Format("-l:""{0}"" -d:""{1}"" {2}.exe", LockFile, mstrFolder, mstrName)) With {.UseShellExecute = False})
-            Await(True)
+            Await(True, Process.Start(New ProcessStartInfo("mono-service", String.Format("--debug -l:""{0}"" -d:""{1}"" {2}.exe", LockFile, mstrFolder, mstrName)) With {.UseShellExecute = False}))
         End Sub
 
         ''' <summary>mono-service runs OnStop on SIGTERM; this returns once the service has ended.</summary>
@@ -66,9 +66,9 @@ Namespace System.ServiceProcess
         End Sub
 
         ''' <summary>Waits up to 30 s until the host runs, or has ended.</summary>
-        Private Sub Await(ByVal blnRunning As Boolean)
+        Private Sub Await(ByVal blnRunning As Boolean, Optional ByVal objStarted As Process = Nothing)
             For i As Integer = 1 To 300
-                If (Host() IsNot Nothing) = blnRunning Then Exit For
+                If (Host() IsNot Nothing) = blnRunning OrElse (objStarted IsNot Nothing AndAlso objStarted.HasExited) Then Exit For
                 Threading.Thread.Sleep(100)
             Next
         End Sub

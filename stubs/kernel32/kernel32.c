@@ -5,12 +5,13 @@
  * native library.
  *   GetPrivateProfileStringA / WritePrivateProfileStringA: one key of one named section of an
  *     INI file (the .ref files). Mono hands strings over as UTF-8.
- *   GetSystemInfo: the SYSTEM_INFO layout that the VB structures declare, from this machine.
+ *   GetSystemInfo: Windows' SYSTEM_INFO, filled from this machine.
  * A VB "ByVal s As String" is copied back into the caller's variable after the call, and Mono
  * reads as many bytes for it as the string had characters: hand_back leaves each string argument
  * readable that way.
  */
 #include <ctype.h>
+#include <stdint.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
@@ -205,20 +206,24 @@ int WritePrivateProfileStringA(char *section, char *key, char *value, char *file
     return done;
 }
 
-/* The fields in the order and sizes that the VB SYSTEM_INFO structures declare. */
+/* Windows' SYSTEM_INFO: its first four bytes are dwOemId or, in a union with it, two WORDs. */
 typedef struct {
-    int dwOemID;
-    int wProcessorArchitecture;
-    int wReserved;
-    int dwPageSize;
-    int lpMinimumApplicationAddress;
-    int lpMaximumApplicationAddress;
-    int dwActiveProcessorMask;
-    int dwNumberOrfProcessors;
-    int dwProcessorType;
-    short dwAllocationGranularity;
-    short wProcessLevel;
-    short wProcessorRevision;
+    union {
+        unsigned int dwOemId;
+        struct {
+            unsigned short wProcessorArchitecture;
+            unsigned short wReserved;
+        };
+    };
+    unsigned int dwPageSize;
+    void *lpMinimumApplicationAddress;
+    void *lpMaximumApplicationAddress;
+    uintptr_t dwActiveProcessorMask;
+    unsigned int dwNumberOfProcessors;
+    unsigned int dwProcessorType;
+    unsigned int dwAllocationGranularity;
+    unsigned short wProcessorLevel;
+    unsigned short wProcessorRevision;
 } SYSTEM_INFO;
 
 void GetSystemInfo(SYSTEM_INFO *info)
@@ -226,9 +231,9 @@ void GetSystemInfo(SYSTEM_INFO *info)
     struct utsname name;
     long cpus = sysconf(_SC_NPROCESSORS_ONLN);
     memset(info, 0, sizeof *info);
-    info->dwPageSize = (int)sysconf(_SC_PAGESIZE);
-    info->dwNumberOrfProcessors = (int)cpus;
-    info->dwActiveProcessorMask = cpus >= 31 ? 0x7FFFFFFF : (1 << cpus) - 1;
+    info->dwPageSize = (unsigned int)sysconf(_SC_PAGESIZE);
+    info->dwNumberOfProcessors = (unsigned int)cpus;
+    info->dwActiveProcessorMask = cpus >= (long)(8 * sizeof(uintptr_t)) ? ~(uintptr_t)0 : ((uintptr_t)1 << cpus) - 1;
     if (uname(&name) == 0) {
         /* Windows' PROCESSOR_ARCHITECTURE_* and PROCESSOR_* codes. */
         if (strcmp(name.machine, "x86_64") == 0) {
