@@ -114,6 +114,18 @@ Public Class SyneRoTests
     End Sub
 
     <Test()>
+    Public Sub ServiceButtonOnAServiceStoppedMeanwhileShowsItStopped()
+        Service().Start()
+        Dim lobjForm As Global.SyneRo.SyneRo = Open()
+        Assert.IsTrue(WaitFor(Function() lobjForm.txt_Service.Text = "已啟動服務", 20), lobjForm.txt_Service.Text)
+        Service().Stop()
+        lobjForm.btn_Service.PerformClick()
+        Assert.IsTrue(WaitFor(Function() lobjForm.txt_Service.Text = "已停止服務", 20), lobjForm.txt_Service.Text)
+        Assert.IsTrue(lobjForm.btn_Service.Enabled)
+        Assert.AreEqual("啟動服務", lobjForm.btn_Service.Text)
+    End Sub
+
+    <Test()>
     Public Sub RefreshNowRegistersAndShowsTheNewResult()
         Service().Start()
         Dim lobjForm As Global.SyneRo.SyneRo = Open()
@@ -134,13 +146,21 @@ Public Class SyneRoTests
     End Sub
 
     <Test()>
-    Public Sub NewerVersionAtStartPromptsAndYesStartsZenbeMex()
+    Public Sub NewerVersionAtStartPromptsAndYesStartsZenbeMexInItsFolder()
         WriteSetting(Suite.Newer, "PC01")
         Dim lobjTexts As New List(Of String)
-        Open(DialogResult.Yes, lobjTexts)
+        ' Started from another directory.
+        Environment.CurrentDirectory = Path.GetTempPath()
+        Try
+            Open(DialogResult.Yes, lobjTexts)
+        Finally
+            Environment.CurrentDirectory = Folder
+        End Try
         CollectionAssert.AreEqual({"已有新的版本，程式將執行更新，是否繼續執行？"}, lobjTexts)
         Assert.IsTrue(WaitFor(Function() Arguments("ZenbeMex").Count > 0), "ZenbeMex did not start")
         Assert.AreEqual("SyneRo.exe" & ChrW(1) & Suite.Newer & "WebService.asmx" & ChrW(1) & "A000", Arguments("ZenbeMex").Values.Single())
+        Dim lobjDirectory As Process = Process.Start(New ProcessStartInfo("readlink", "/proc/" & Arguments("ZenbeMex").Keys.Single().Id & "/cwd") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Assert.AreEqual(Folder.TrimEnd("/"c), lobjDirectory.StandardOutput.ReadToEnd().Trim())
     End Sub
 
     <Test()>

@@ -60,8 +60,9 @@ Public Class SyneRo
     Private Sub TM_CheckService_Tick(sender As System.Object, e As System.EventArgs) Handles TM_CheckService.Tick
         Try
             TM_CheckService.Stop()
-            ' A fresh controller is made on every check. btn_Service_Click relies on this field
-            ' being set here.
+            ' A fresh controller is made on every check, and the last one is released.
+            ' btn_Service_Click relies on this field being set here.
+            If mobjService IsNot Nothing Then mobjService.Dispose()
             mobjService = New ServiceProcess.ServiceController("BelvoTro")
             ' Pending states restart the timer, so it polls every 2000 ms until a settled state.
             ' Settled states leave the timer stopped and record the status.
@@ -113,7 +114,9 @@ Public Class SyneRo
             End Select
             CheckService()
         Catch ex As Exception
-
+            ' A failed stop or start, such as on a state changed meanwhile, still shows the status
+            ' and frees the button.
+            CheckService()
         End Try
     End Sub
 
@@ -241,14 +244,15 @@ Public Class SyneRo
 
         ' Every path below ends the application, whatever the answer.
         If MessageBox.Show("已有新的版本，程式將執行更新，是否繼續執行？", "DorvaLia Connect", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
-            ' This is a relative path, resolved against the current directory rather than
-            ' StartupPath.
-            If My.Computer.FileSystem.FileExists("ZenbeMex.exe") Then
+            ' The updater is the one beside this program, whatever the current directory.
+            If My.Computer.FileSystem.FileExists(Application.StartupPath & "\ZenbeMex.exe") Then
                 Dim oProcess As New Process
                 ' Exit only tells the forms to close. The lines after it still run, so the updater
                 ' starts.
                 Application.Exit()
-                oProcess.StartInfo.FileName = "ZenbeMex.exe"
+                oProcess.StartInfo.FileName = Application.StartupPath & "\ZenbeMex.exe"
+                ' The updater writes into its current directory.
+                oProcess.StartInfo.WorkingDirectory = Application.StartupPath
                 ' Three fields joined by ChrW(1): the caller executable, the service URL and the
                 ' company ID.
                 oProcess.StartInfo.Arguments = "SyneRo.exe" & ChrW(1) & strSysUrl & ChrW(1) & CommonModule.gstrCompID

@@ -19,6 +19,7 @@ Namespace System.ServiceProcess
     End Enum
 
     Public Class ServiceController
+        Inherits ComponentModel.Component
         Private ReadOnly mstrName As String
         Private ReadOnly mstrFolder As String = Directory.GetCurrentDirectory()
 
