@@ -42,6 +42,21 @@ Public Class ZenbeMexTests
     End Sub
 
     <Test()>
+    Public Sub WithoutTheServiceInstalledTheUpdateStillRuns()
+        Dim lstrFolder As String = Path.Combine(Path.GetTempPath(), "ZenbeMexTests")
+        Directory.CreateDirectory(lstrFolder)
+        Environment.CurrentDirectory = lstrFolder
+        Try
+            Dim lobjForm As Global.ZenbeMex.ZenbeMex = Updater("", Suite.Current)
+            CollectionAssert.AreEqual({"...線上更新檔案完成..."}, Answering(Sub() lobjForm.Show(), Function() lobjForm.IsDisposed))
+            Assert.AreEqual("top file" & vbLf, File.ReadAllText(Path.Combine(lstrFolder, "ReadMe.txt")))
+        Finally
+            Environment.CurrentDirectory = Folder
+            Directory.Delete(lstrFolder, True)
+        End Try
+    End Sub
+
+    <Test()>
     Public Sub NoFilesOnTheServerIsReportedAndEnds()
         Dim lobjForm As Global.ZenbeMex.ZenbeMex = Updater("SyneRo.exe", Suite.Newer)
         CollectionAssert.AreEqual({"找不到更新的檔案，請通知系統管理員！"}, Answering(Sub() lobjForm.Show(), Function() lobjForm.IsDisposed))

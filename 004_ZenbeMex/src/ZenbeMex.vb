@@ -36,6 +36,7 @@ Public Class ZenbeMex
         Try
             TM_CheckService.Stop()
 
+            If mobjService IsNot Nothing Then mobjService.Dispose()
             mobjService = New System.ServiceProcess.ServiceController("BelvoTro")
 
             Select Case mobjService.Status
@@ -137,6 +138,7 @@ Public Class ZenbeMex
                         pFile.Write(bytData, 0, bytData.Length)
                         pFile.Close()
                     Catch ex As Exception
+                        If pFile IsNot Nothing Then pFile.Close()
                         System.Windows.Forms.MessageBox.Show(strFile & " 檔更新失敗...", "", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
                         Exit Sub
                     End Try
@@ -154,7 +156,8 @@ Public Class ZenbeMex
             If mstrArgs.Trim <> "" Then
                 If System.IO.File.Exists(mstrArgs) Then
                     mobjService = New System.ServiceProcess.ServiceController("BelvoTro")
-                    mobjService.Start()
+                    ' A service that is not installed (status 0) is not started.
+                    If mintServiceStatus <> 0 Then mobjService.Start()
 
                     If mstrArgs.ToLower <> "" Then
                         Dim pProcess As New System.Diagnostics.Process
@@ -284,7 +287,8 @@ Public Class ZenbeMex
 
     Private Sub RunUpdate()
         Try
-            If mintServiceStatus = 2 Then
+            ' Stopped (2), or not installed (0): there is nothing to stop.
+            If mintServiceStatus = 2 OrElse mintServiceStatus = 0 Then
                 If CheckDrasarex() = False Then
                     Throw New Exception
                 End If

@@ -1,10 +1,11 @@
 ''' <summary>
 ''' Stand-in for the Windows service control manager, which Linux does not have (Mono's own
 ''' ServiceController throws NotImplementedException there). SyneRo and ZenbeMex reference it in
-''' place of System.ServiceProcess. The service named N is N.exe in the current directory, hosted by
-''' Mono's mono-service with the lock file N.lock there, as the README starts it. The programs run in
-''' their folder, and mono-service's -d: makes it the service's; the application base does not serve:
-''' a program started by a Windows path (dir\ZenbeMex.exe, as BelvoTro starts it) gets the folder above.
+''' place of System.ServiceProcess. The service named N is N.exe in the current directory (not
+''' installed where there is none), hosted by Mono's mono-service with the lock file N.lock there, as
+''' the README starts it. The programs run in their folder, and mono-service's -d: makes it the
+''' service's; the application base does not serve: a program started by a Windows path
+''' (dir\ZenbeMex.exe, as BelvoTro starts it) gets the folder above.
 ''' </summary>
 Namespace System.ServiceProcess
 
@@ -43,8 +44,14 @@ Namespace System.ServiceProcess
             Return Nothing
         End Function
 
+        ''' <summary>Throws, as the service control manager does, for a service that is not installed.</summary>
+        Private Sub CheckInstalled()
+            If Not File.Exists(Path.Combine(mstrFolder, mstrName & ".exe")) Then Throw New InvalidOperationException(mstrName & " is not installed.")
+        End Sub
+
         Public ReadOnly Property Status As ServiceControllerStatus
             Get
+                CheckInstalled()
                 Return If(Host() Is Nothing, ServiceControllerStatus.Stopped, ServiceControllerStatus.Running)
             End Get
         End Property
@@ -55,6 +62,7 @@ Namespace System.ServiceProcess
         ''' callers poll Status. The host stays in the foreground (--debug) so that its end is seen.
         ''' </summary>
         Public Sub Start()
+            CheckInstalled()
             ' mono-service does not start while the lock file of an ended host is left.
             If Host() Is Nothing Then File.Delete(LockFile)
             Await(True, Process.Start(New ProcessStartInfo("mono-service", String.Format("--debug -l:""{0}"" -d:""{1}"" {2}.exe", LockFile, mstrFolder, mstrName)) With {.UseShellExecute = False}))
