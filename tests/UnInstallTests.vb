@@ -10,16 +10,9 @@ Public Class UnInstallTests
 
     <SetUp()>
     Public Sub Clean()
-        ReleaseFiles()
         File.Delete(mstrLog)
         WriteUnSys(cntProduct)
         File.WriteAllText(Path.Combine(Folder, "MsgText.ref"), "確定要移除嗎？$BR$第二行", Encoding.Unicode)
-    End Sub
-
-    ''' <summary>The form leaves UnSys.ref and MsgText.ref open until its readers are collected.</summary>
-    Private Sub ReleaseFiles()
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
     End Sub
 
     Private Sub WriteUnSys(ByVal strProduct As String)
@@ -51,7 +44,6 @@ Public Class UnInstallTests
     <Test()>
     Public Sub MissingOrBlankMessageFileShowsTheBuiltInMessage()
         For Each lstrText As String In {Nothing, "  "}
-            ReleaseFiles()
             File.Delete(Path.Combine(Folder, "MsgText.ref"))
             If lstrText IsNot Nothing Then File.WriteAllText(Path.Combine(Folder, "MsgText.ref"), lstrText, Encoding.Unicode)
             Dim lobjForm As Global.UnInstall.frmUnInstall = Open()

@@ -81,9 +81,10 @@ Public Class frmUnInstall
 
             If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\MsgText.ref") = True Then
                 ' A file without a byte order mark is read as UTF-16 little-endian.
-                Dim mobjJPReader As New System.IO.StreamReader(My.Application.Info.DirectoryPath & "\MsgText.ref", System.Text.Encoding.Unicode)
-                ' The marker $BR$ in the file becomes a line break.
-                mstrMsg = Replace(mobjJPReader.ReadToEnd, "$BR$", vbCrLf)
+                Using mobjJPReader As New System.IO.StreamReader(My.Application.Info.DirectoryPath & "\MsgText.ref", System.Text.Encoding.Unicode)
+                    ' The marker $BR$ in the file becomes a line break.
+                    mstrMsg = Replace(mobjJPReader.ReadToEnd, "$BR$", vbCrLf)
+                End Using
             End If
 
             ' If the file is missing or holds only blanks, the built-in message is shown.
@@ -110,70 +111,71 @@ Public Class frmUnInstall
         Try
 
             If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\UnSys.ref") = True Then
-                Dim mObjFileHandle As New System.IO.StreamReader(My.Application.Info.DirectoryPath & "\UnSys.ref", System.Text.Encoding.Unicode)
-                Dim mstrInLine As String
+                Using mObjFileHandle As New System.IO.StreamReader(My.Application.Info.DirectoryPath & "\UnSys.ref", System.Text.Encoding.Unicode)
+                    Dim mstrInLine As String
 
-                Do
-                    mstrInLine = ""
-                    mstrInLine = mObjFileHandle.ReadLine
-                    ' Lines with no "=" or more than one "=" are skipped, so a value cannot
-                    ' contain "=". Empty keys or values are skipped as well.
-                    If mstrInLine.Split("="c).Length = 2 Then
-                        If mstrInLine.Split("="c)(0).Trim <> "" Then
-                            If mstrInLine.Split("="c)(1).Trim <> "" Then
-                                ' Keys are matched without regard to case or surrounding spaces.
-                                ' Unknown keys are ignored.
-                                Select Case mstrInLine.Split("="c)(0).ToUpper.Trim
-                                    Case "BackGroundImage".ToUpper.Trim
-                                        '背景圖片
-                                        If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
-                                            Me.BackgroundImage = Nothing '清空背景圖片
-                                            ' Paths are relative to the program's folder.
-                                            ' Image.FromFile keeps the file locked while the image
-                                            ' is in use.
-                                            Me.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
-                                        End If
-                                    Case "UnInstallProject".ToUpper.Trim
-                                        '產品編號
-                                        If mstrInLine.Split("="c)(1).Trim.Substring(0, 1) <> "{" Then mstrProject &= "{"   '補上大括號
-                                        ' Values are appended, so a second UnInstallProject line
-                                        ' is joined to the first. The joined text then fails the
-                                        ' GUID check, and nothing is removed.
-                                        mstrProject &= mstrInLine.Split("="c)(1).Trim
-                                        If mstrInLine.Split("="c)(1).Trim.Substring(mstrInLine.Split("="c)(1).Trim.Length - 1, 1) <> "}" Then mstrProject &= "}"   '補上大括號
+                    Do
+                        mstrInLine = ""
+                        mstrInLine = mObjFileHandle.ReadLine
+                        ' Lines with no "=" or more than one "=" are skipped, so a value cannot
+                        ' contain "=". Empty keys or values are skipped as well.
+                        If mstrInLine.Split("="c).Length = 2 Then
+                            If mstrInLine.Split("="c)(0).Trim <> "" Then
+                                If mstrInLine.Split("="c)(1).Trim <> "" Then
+                                    ' Keys are matched without regard to case or surrounding spaces.
+                                    ' Unknown keys are ignored.
+                                    Select Case mstrInLine.Split("="c)(0).ToUpper.Trim
+                                        Case "BackGroundImage".ToUpper.Trim
+                                            '背景圖片
+                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
+                                                Me.BackgroundImage = Nothing '清空背景圖片
+                                                ' Paths are relative to the program's folder.
+                                                ' Image.FromFile keeps the file locked while the image
+                                                ' is in use.
+                                                Me.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
+                                            End If
+                                        Case "UnInstallProject".ToUpper.Trim
+                                            '產品編號
+                                            If mstrInLine.Split("="c)(1).Trim.Substring(0, 1) <> "{" Then mstrProject &= "{"   '補上大括號
+                                            ' Values are appended, so a second UnInstallProject line
+                                            ' is joined to the first. The joined text then fails the
+                                            ' GUID check, and nothing is removed.
+                                            mstrProject &= mstrInLine.Split("="c)(1).Trim
+                                            If mstrInLine.Split("="c)(1).Trim.Substring(mstrInLine.Split("="c)(1).Trim.Length - 1, 1) <> "}" Then mstrProject &= "}"   '補上大括號
 
-                                    Case "ProJectName".ToUpper.Trim
-                                        '產品名稱
-                                        Me.lbl_BottomMsg.Text = mstrInLine.Split("="c)(1).Trim
-                                    Case "ConfirmInImage".ToUpper.Trim
-                                        '確定移除按鍵_進去圖片(When Mouse in)
-                                        If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
-                                            mobjConfirmInImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
-                                        End If
-                                    Case "ConfirmOutImage".ToUpper.Trim
-                                        '確定移除按鍵_離開圖片(When Mouse out)
-                                        If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
-                                            mobjConfirmOutImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
-                                        End If
-                                    Case "ExitInImage".ToUpper.Trim
-                                        '取消移除按鍵_進去圖片(When Mouse in)
-                                        If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
-                                            mobjExitInImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
-                                        End If
-                                    Case "ExitOutImage".ToUpper.Trim
-                                        '取消移除按鍵_離開圖片(When Mouse out)
-                                        If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
-                                            mobjExitOutImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
-                                        End If
-                                    Case "ConfirmText".ToUpper.Trim
-                                        Me.lbl_Confirm.Text = mstrInLine.Split("="c)(1).Trim
-                                    Case "ExitText".ToUpper.Trim
-                                        Me.lbl_Exit.Text = mstrInLine.Split("="c)(1).Trim
-                                End Select
+                                        Case "ProJectName".ToUpper.Trim
+                                            '產品名稱
+                                            Me.lbl_BottomMsg.Text = mstrInLine.Split("="c)(1).Trim
+                                        Case "ConfirmInImage".ToUpper.Trim
+                                            '確定移除按鍵_進去圖片(When Mouse in)
+                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
+                                                mobjConfirmInImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
+                                            End If
+                                        Case "ConfirmOutImage".ToUpper.Trim
+                                            '確定移除按鍵_離開圖片(When Mouse out)
+                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
+                                                mobjConfirmOutImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
+                                            End If
+                                        Case "ExitInImage".ToUpper.Trim
+                                            '取消移除按鍵_進去圖片(When Mouse in)
+                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
+                                                mobjExitInImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
+                                            End If
+                                        Case "ExitOutImage".ToUpper.Trim
+                                            '取消移除按鍵_離開圖片(When Mouse out)
+                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
+                                                mobjExitOutImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
+                                            End If
+                                        Case "ConfirmText".ToUpper.Trim
+                                            Me.lbl_Confirm.Text = mstrInLine.Split("="c)(1).Trim
+                                        Case "ExitText".ToUpper.Trim
+                                            Me.lbl_Exit.Text = mstrInLine.Split("="c)(1).Trim
+                                    End Select
+                                End If
                             End If
                         End If
-                    End If
-                Loop Until mObjFileHandle.EndOfStream = True
+                    Loop Until mObjFileHandle.EndOfStream = True
+                End Using
             End If
 
         Catch ex As Exception
