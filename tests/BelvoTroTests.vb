@@ -40,7 +40,8 @@ Public Class BelvoTroTests
     Public Sub ServiceStartRegistersAndStopClearsTheIP()
         WriteSetting(Suite.Current, "PC01")
         Service().Start()
-        Assert.IsTrue(WaitFor(Function() ReadKey("ReadResult.ref", "Msg") <> ""), "no ReadResult.ref")
+        ' IPAddress is the last key the service writes.
+        Assert.IsTrue(WaitFor(Function() ReadKey("ReadResult.ref", "IPAddress") <> ""), "no ReadResult.ref")
         Assert.AreEqual("IP位址更新成功！", ReadKey("ReadResult.ref", "Msg"))
         Assert.AreEqual("0", ReadKey("ReadResult.ref", "Error"))
         Assert.AreEqual("127.0.0.1", ReadKey("ReadResult.ref", "IPAddress"))
