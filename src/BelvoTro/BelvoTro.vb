@@ -94,10 +94,10 @@ Public Class BelvoTro
         Dim lpMinimumApplicationAddress As IntPtr
         Dim lpMaximumApplicationAddress As IntPtr
         Dim dwActiveProcessorMask As IntPtr
-        Dim dwNumberOrfProcessors As Integer
+        Dim dwNumberOfProcessors As Integer
         Dim dwProcessorType As Integer
         Dim dwAllocationGranularity As Integer
-        Dim wProcessLevel As Int16
+        Dim wProcessorLevel As Int16
         Dim wProcessorRevision As Int16
     End Structure
 #End Region

@@ -44,10 +44,10 @@ Module CommonModule
         Dim lpMinimumApplicationAddress As IntPtr
         Dim lpMaximumApplicationAddress As IntPtr
         Dim dwActiveProcessorMask As IntPtr
-        Dim dwNumberOrfProcessors As Int32
+        Dim dwNumberOfProcessors As Int32
         Dim dwProcessorType As Int32
         Dim dwAllocationGranularity As Int32
-        Dim wProcessLevel As Int16
+        Dim wProcessorLevel As Int16
         Dim wProcessorRevision As Int16
     End Structure
 
