@@ -161,7 +161,7 @@ Public Class BelvoTro
             ' UpDateSec is read as minutes: "30" gives 30 * 60 * 1000 = 1,800,000 ms. An empty or
             ' non-numeric value throws here, and the service does not start.
             mobjTimer = New System.Timers.Timer(CDbl(mstrSec) * 60 * 1000)
-            AddHandler mobjTimer.Elapsed, AddressOf Timer1_Tick
+            AddHandler mobjTimer.Elapsed, AddressOf mobjTimer_Elapsed
             mobjTimer.AutoReset = True
             mobjTimer.Enabled = True
 
@@ -257,7 +257,7 @@ Public Class BelvoTro
     End Sub
 
 
-    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
+    Private Sub mobjTimer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
         Dim lstrResult As String = ""
         ' The timer is stopped before the web call so a slow RefreshIP cannot overlap the next
         ' tick.

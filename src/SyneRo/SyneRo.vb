@@ -11,7 +11,7 @@ Public Class SyneRo
     Private mobjService As ServiceProcess.ServiceController
     Private mintServiceStatus As CommonModule.ServiceStatus = CommonModule.ServiceStatus.ServiceStart
 
-    Private Sub BelvoTro_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SyneRo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strMsg As String
         Dim strPath As String = ""
         strMsg = ""
@@ -53,7 +53,7 @@ Public Class SyneRo
         Me.Close()
     End Sub
     '更新狀態用Timer
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TM_CheckStatus.Tick
+    Private Sub TM_CheckStatus_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TM_CheckStatus.Tick
         ReadStatus()
     End Sub
     '檢查服務狀態Timer
