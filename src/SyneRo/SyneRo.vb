@@ -24,8 +24,8 @@ Public Class SyneRo
             If Not strPath.EndsWith("\") Then strPath = strPath & "\"
             ' Both files sit beside the executable and are read as INI files: Setting.ref under
             ' [Setting], ReadResult.ref under [Message].
-            mstrSetPath = strPath & "Setting.ref"
-            mstrMsgPath = strPath & "ReadResult.ref"
+            mstrSetPath = strPath & CommonModule.cntSetFileName
+            mstrMsgPath = strPath & CommonModule.cntMsgFileName
             ReadStatus()
 
             ' True only when the server answers "-4". Any other answer or any failure returns
@@ -157,15 +157,15 @@ Public Class SyneRo
 
         ' Runs on every TM_CheckStatus tick and after the settings dialog, so edits made by the
         ' service or the dialog appear within about 2 s.
-        CommonModule.gstrSysUrl = CommonModule.gobjIni.GetIniSectionKey("Setting", "SysUrl", mstrSetPath)
-        CommonModule.gstrUpID = CommonModule.gobjIni.GetIniSectionKey("Setting", "UpDateID", mstrSetPath)
-        CommonModule.gstrSec = CommonModule.gobjIni.GetIniSectionKey("Setting", "UpDateSec", mstrSetPath)
-        CommonModule.gstrCompID = CommonModule.gobjIni.GetIniSectionKey("Setting", "CompanyID", mstrSetPath)
+        CommonModule.gstrSysUrl = CommonModule.gobjIni.GetIniSectionKey(CommonModule.cntSetSession, "SysUrl", mstrSetPath)
+        CommonModule.gstrUpID = CommonModule.gobjIni.GetIniSectionKey(CommonModule.cntSetSession, "UpDateID", mstrSetPath)
+        CommonModule.gstrSec = CommonModule.gobjIni.GetIniSectionKey(CommonModule.cntSetSession, "UpDateSec", mstrSetPath)
+        CommonModule.gstrCompID = CommonModule.gobjIni.GetIniSectionKey(CommonModule.cntSetSession, "CompanyID", mstrSetPath)
 
-        CommonModule.gstrMsg = CommonModule.gobjIni.GetIniSectionKey("Message", "Msg", mstrMsgPath)
-        CommonModule.gstrError = CommonModule.gobjIni.GetIniSectionKey("Message", "Error", mstrMsgPath)
-        CommonModule.gstrUpdateTime = CommonModule.gobjIni.GetIniSectionKey("Message", "UpdateTime", mstrMsgPath)
-        CommonModule.gstrIP = CommonModule.gobjIni.GetIniSectionKey("Message", "IPAddress", mstrMsgPath)
+        CommonModule.gstrMsg = CommonModule.gobjIni.GetIniSectionKey(CommonModule.cntMsgSession, "Msg", mstrMsgPath)
+        CommonModule.gstrError = CommonModule.gobjIni.GetIniSectionKey(CommonModule.cntMsgSession, "Error", mstrMsgPath)
+        CommonModule.gstrUpdateTime = CommonModule.gobjIni.GetIniSectionKey(CommonModule.cntMsgSession, "UpdateTime", mstrMsgPath)
+        CommonModule.gstrIP = CommonModule.gobjIni.GetIniSectionKey(CommonModule.cntMsgSession, "IPAddress", mstrMsgPath)
 
         txt_SysUrl.Text = CommonModule.gstrSysUrl
         txt_UpID.Text = CommonModule.gstrUpID
@@ -240,7 +240,7 @@ Public Class SyneRo
         If Not strSysUrl.EndsWith("/") Then
             strSysUrl = strSysUrl & "/"
         End If
-        strSysUrl = strSysUrl & "WebService.asmx"
+        strSysUrl = strSysUrl & CommonModule.cntWebServiceName
 
         ' Every path below ends the application, whatever the answer.
         If MessageBox.Show("已有新的版本，程式將執行更新，是否繼續執行？", "DorvaLia Connect", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.Yes Then
@@ -331,14 +331,14 @@ Public Class SyneRo
             If Not strSysUrl.EndsWith("/") Then
                 strSysUrl = strSysUrl & "/"
             End If
-            strSysUrl = strSysUrl & "WebService.asmx"
+            strSysUrl = strSysUrl & CommonModule.cntWebServiceName
 
             Try
                 CommonModule.gstrIP = ""
                 ws.Url = strSysUrl
 
                 ' The soft kind and the version go in the order LyCheckSoftVar declares them.
-                strResult = ws.LyCheckSoftVar("8500", CommonModule.gstrCompID, CommonModule.gintSoftKind, CommonModule.gstrVar, Nothing)
+                strResult = ws.LyCheckSoftVar(CommonModule.cntDocKey, CommonModule.gstrCompID, CommonModule.gintSoftKind, CommonModule.gstrVar, Nothing)
                 If strResult <> "-4" Then
                     blnResult = False
                 End If

@@ -54,8 +54,8 @@ Public Class frm_Setting
                     If Not strStartupPath.EndsWith("\") Then
                         strStartupPath &= "\"
                     End If
-                    strStartupPath &= "ReadResult.ref"
-                    gobjIni.SetIniSectionKey("Message", "Msg", strResult, strStartupPath)
+                    strStartupPath &= cntMsgFileName
+                    gobjIni.SetIniSectionKey(cntMsgSession, "Msg", strResult, strStartupPath)
                 End If
                 SetIniFile(False)
                 Me.Close()
@@ -89,7 +89,7 @@ Public Class frm_Setting
             If Not strStartupPath.EndsWith("\") Then
                 strStartupPath &= "\"
             End If
-            strStartupPath &= "Setting.ref"
+            strStartupPath &= cntSetFileName
 
             ' When gstrVar starts with "1" the company code is hidden and fixed to "A000", so that
             ' value is what gets registered and saved.
@@ -114,19 +114,19 @@ Public Class frm_Setting
             ' True loads the four keys into the fields; False writes the fields back to
             ' Setting.ref.
             If blnRead Then
-                txt_SysUrl.Text = gobjIni.GetIniSectionKey("Setting", "SysUrl", strStartupPath)
-                txt_UpID.Text = gobjIni.GetIniSectionKey("Setting", "UpDateID", strStartupPath)
-                txt_Sec.Text = gobjIni.GetIniSectionKey("Setting", "UpDateSec", strStartupPath)
+                txt_SysUrl.Text = gobjIni.GetIniSectionKey(cntSetSession, "SysUrl", strStartupPath)
+                txt_UpID.Text = gobjIni.GetIniSectionKey(cntSetSession, "UpDateID", strStartupPath)
+                txt_Sec.Text = gobjIni.GetIniSectionKey(cntSetSession, "UpDateSec", strStartupPath)
                 ' CompanyID is read only when the field is shown, so the fixed "A000" is not
                 ' overwritten.
                 If blnIsT100 Then
-                    txt_compid.Text = gobjIni.GetIniSectionKey("Setting", "CompanyID", strStartupPath)
+                    txt_compid.Text = gobjIni.GetIniSectionKey(cntSetSession, "CompanyID", strStartupPath)
                 End If
             Else
-                gobjIni.SetIniSectionKey("Setting", "SysUrl", txt_SysUrl.Text, strStartupPath)
-                gobjIni.SetIniSectionKey("Setting", "UpDateID", txt_UpID.Text, strStartupPath)
-                gobjIni.SetIniSectionKey("Setting", "UpDateSec", txt_Sec.Text, strStartupPath)
-                gobjIni.SetIniSectionKey("Setting", "CompanyID", txt_compid.Text, strStartupPath)
+                gobjIni.SetIniSectionKey(cntSetSession, "SysUrl", txt_SysUrl.Text, strStartupPath)
+                gobjIni.SetIniSectionKey(cntSetSession, "UpDateID", txt_UpID.Text, strStartupPath)
+                gobjIni.SetIniSectionKey(cntSetSession, "UpDateSec", txt_Sec.Text, strStartupPath)
+                gobjIni.SetIniSectionKey(cntSetSession, "CompanyID", txt_compid.Text, strStartupPath)
             End If
         Catch ex As Exception
 
