@@ -429,7 +429,6 @@ Public Class BelvoTro
             Dim i As Integer
             lstrPath = My.Application.Info.DirectoryPath
             '檢查是否已執行中
-            lblnFound = False
             For Each lobjProcess In Process.GetProcesses
                 If lobjProcess.ProcessName.ToLower() = "zenbemex" Then
                     System.Threading.Thread.Sleep(1000)

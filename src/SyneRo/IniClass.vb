@@ -31,8 +31,7 @@ Public Class IniClass
     Public Function SetIniSectionKey(ByVal sSection As String, ByVal sKey As String, ByVal sValue As String, ByVal sIniFileName As String) As Boolean
         Dim lngRet As Integer = WritePrivateProfileString(sSection, sKey, sValue, sIniFileName)
         ' The API returns zero on failure.
-        Dim blnRet As Boolean = IIf(lngRet = 0, False, True)
-        Return blnRet
+        Return lngRet <> 0
     End Function
 
     '取得指定段落的鍵數
@@ -107,15 +106,13 @@ Public Class IniClass
 
     '刪除段落
     Public Sub DeleteSection(ByVal sSection As String, ByVal sIniFileName As String)
-        Dim lngRet As Integer
         ' A null key name removes the whole section.
-        lngRet = WritePrivateProfileString(sSection, vbNullString, vbNullString, sIniFileName)
+        WritePrivateProfileString(sSection, vbNullString, vbNullString, sIniFileName)
     End Sub
 
     '刪除段落中的鍵
     Public Sub DeleteSectionKey(ByVal sSection As String, ByVal sKey As String, ByVal sIniFileName As String)
-        Dim lngRet As Integer
         ' A null value removes only this key.
-        lngRet = WritePrivateProfileString(sSection, sKey, vbNullString, sIniFileName)
+        WritePrivateProfileString(sSection, sKey, vbNullString, sIniFileName)
     End Sub
 End Class

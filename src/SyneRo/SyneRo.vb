@@ -12,9 +12,7 @@ Public Class SyneRo
     Private mintServiceStatus As CommonModule.ServiceStatus = CommonModule.ServiceStatus.ServiceStart
 
     Private Sub SyneRo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim strMsg As String
         Dim strPath As String = ""
-        strMsg = ""
         Try
             UpdateSpecialFile()
             '取檔案版本
@@ -201,7 +199,6 @@ Public Class SyneRo
     End Sub
 
     Private Sub ChangeButton()
-        Dim strMsg As String = "服務已停止！"
         Try
             btn_Service.Enabled = True
             btn_RefreshIP.Enabled = False
@@ -280,7 +277,6 @@ Public Class SyneRo
             strArr = mstrSpecialNm.Split(","c)
             strPath = My.Application.Info.DirectoryPath
 
-            blnIsRunning = False
             ' Waits 1 s for each updater process found. If any is still running afterwards, the
             ' exception leads to the error message and exit.
             For Each oProcess In Process.GetProcesses()

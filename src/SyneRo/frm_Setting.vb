@@ -13,7 +13,6 @@ Public Class frm_Setting
     Private Sub btn_Save_Click(sender As System.Object, e As System.EventArgs) Handles btn_Save.Click
         Dim blnFlag As Boolean = False
         Dim strResult As String
-        Dim strProName As String = "Setting"
         Dim strStartupPath As String = ""
 
         strResult = ""

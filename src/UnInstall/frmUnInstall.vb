@@ -115,7 +115,6 @@ Public Class frmUnInstall
                     Dim mstrInLine As String
 
                     Do
-                        mstrInLine = ""
                         mstrInLine = mObjFileHandle.ReadLine
                         ' Lines with no "=" or more than one "=" are skipped, so a value cannot
                         ' contain "=". Empty keys or values are skipped as well.

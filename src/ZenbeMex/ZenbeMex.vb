@@ -17,8 +17,6 @@ Public Class ZenbeMex
 
     Private Sub LyClientUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim strError As String = ""
-
         Try
             Me.Show()
             System.Threading.Thread.Sleep(2000)
@@ -159,7 +157,7 @@ Public Class ZenbeMex
                     ' A service that is not installed (status 0) is not started.
                     If mintServiceStatus <> 0 Then mobjService.Start()
 
-                    If mstrArgs.ToLower <> "" Then
+                    If mstrArgs <> "" Then
                         Dim pProcess As New System.Diagnostics.Process
 
                         pProcess.StartInfo.FileName = mstrArgs
