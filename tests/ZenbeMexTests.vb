@@ -14,7 +14,7 @@ Public Class ZenbeMexTests
     ''' <summary>The updater as SyneRo starts it: "SyneRo.exe", the web service URL and the company.</summary>
     Private Function Updater(ByVal strCaller As String, ByVal strSysUrl As String) As Global.ZenbeMex.ZenbeMex
         Dim lobjForm As New Global.ZenbeMex.ZenbeMex
-        SetField(lobjForm, "mstrArgs", strCaller)
+        SetField(lobjForm, "mstrCaller", strCaller)
         SetField(lobjForm, "mstrUrl", strSysUrl.TrimEnd("/"c) & "/WebService.asmx")
         SetField(lobjForm, "mstrCompID", "A000")
         Return lobjForm

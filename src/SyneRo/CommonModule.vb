@@ -64,7 +64,7 @@ Module CommonModule
         Dim objWS As localhost.WebService
         Dim blnOK As Boolean = True
         Dim strMsgFileName As String = ""
-        Dim strDocKey As String = ""
+        Dim strRtn As String = ""
         Dim strErr As String = "1"
 
         Try
@@ -116,23 +116,23 @@ Module CommonModule
                 ' The IP sent is the one last saved in the result file. It is empty when the file
                 ' or the key does not exist.
                 gstrIP = gobjIni.GetIniSectionKey(cntMsgSession, "IPAddress", strMsgFileName)
-                strDocKey = objWS.RefreshIP(cntDocKey, strCompID, strUpID, gstrMac, gstrPcName, strSec, gdteUpdate, gstrIP, gstrVar, gintSoftKind)
+                strRtn = objWS.RefreshIP(cntDocKey, strCompID, strUpID, gstrMac, gstrPcName, strSec, gdteUpdate, gstrIP, gstrVar, gintSoftKind)
             Catch ex As Exception
-                strDocKey = "-6"
+                strRtn = "-6"
                 blnOK = False
             End Try
 
-            Select Case strDocKey
+            Select Case strRtn
                 Case "0"
                     strMsg = "IP位址更新成功！"
                     ' Error stays "1" for every other code. When blnReWrite is False, a successful
-                    ' update is followed by ClearIP, whose result replaces strDocKey but is not
+                    ' update is followed by ClearIP, whose result replaces strRtn but is not
                     ' checked again.
                     strErr = 0
                     '防止網路不穩定或斷線，stored procedure 會比WebService傳回 0 的速度較慢
                     If Not blnReWrite Then
                         '沒有更換IP
-                        strDocKey = objWS.ClearIP(cntDocKey, strCompID, strUpID, gstrMac, gdteUpdate)
+                        strRtn = objWS.ClearIP(cntDocKey, strCompID, strUpID, gstrMac, gdteUpdate)
                     End If
                 Case "-1"
                     strMsg = "伺服器端找不到此識別碼！"
@@ -154,7 +154,7 @@ Module CommonModule
                 Case "-9"
                     strMsg = "公司代碼輸入錯誤!"
                 Case Else
-                    strMsg = strDocKey
+                    strMsg = strRtn
                     blnOK = False
             End Select
             ' When blnReWrite is False the result file is left untouched.

@@ -75,21 +75,21 @@ Public Class frmUnInstall
     Function GetMsgText() As String
         GetMsgText = ""
 
-        Dim mstrMsg As String = ""
+        Dim strMsg As String = ""
 
         Try
 
             If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\MsgText.ref") = True Then
                 ' A file without a byte order mark is read as UTF-16 little-endian.
-                Using mobjJPReader As New System.IO.StreamReader(My.Application.Info.DirectoryPath & "\MsgText.ref", System.Text.Encoding.Unicode)
+                Using objReader As New System.IO.StreamReader(My.Application.Info.DirectoryPath & "\MsgText.ref", System.Text.Encoding.Unicode)
                     ' The marker $BR$ in the file becomes a line break.
-                    mstrMsg = Replace(mobjJPReader.ReadToEnd, "$BR$", vbCrLf)
+                    strMsg = Replace(objReader.ReadToEnd, "$BR$", vbCrLf)
                 End Using
             End If
 
             ' If the file is missing or holds only blanks, the built-in message is shown.
-            If mstrMsg Is Nothing OrElse mstrMsg.Trim = "" Then
-                mstrMsg = vbCrLf & "移除程式會將本程式完整由此電腦移除是否確定要將程式移除，" & vbCrLf & vbCrLf & _
+            If strMsg Is Nothing OrElse strMsg.Trim = "" Then
+                strMsg = vbCrLf & "移除程式會將本程式完整由此電腦移除是否確定要將程式移除，" & vbCrLf & vbCrLf & _
                           "若確定要移除請點選左下方的【確定移除】按鍵" & vbCrLf & vbCrLf & _
                           "否則請點選右下方的【取消移除】離開移除程式。"
             End If
@@ -99,7 +99,7 @@ Public Class frmUnInstall
             Exit Function
         End Try
 
-        Return mstrMsg
+        Return strMsg
 
     End Function
 
@@ -111,69 +111,69 @@ Public Class frmUnInstall
         Try
 
             If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\UnSys.ref") = True Then
-                Using mObjFileHandle As New System.IO.StreamReader(My.Application.Info.DirectoryPath & "\UnSys.ref", System.Text.Encoding.Unicode)
-                    Dim mstrInLine As String
+                Using objFileHandle As New System.IO.StreamReader(My.Application.Info.DirectoryPath & "\UnSys.ref", System.Text.Encoding.Unicode)
+                    Dim strInLine As String
 
                     Do
-                        mstrInLine = mObjFileHandle.ReadLine
+                        strInLine = objFileHandle.ReadLine
                         ' Lines with no "=" or more than one "=" are skipped, so a value cannot
                         ' contain "=". Empty keys or values are skipped as well.
-                        If mstrInLine.Split("="c).Length = 2 Then
-                            If mstrInLine.Split("="c)(0).Trim <> "" Then
-                                If mstrInLine.Split("="c)(1).Trim <> "" Then
+                        If strInLine.Split("="c).Length = 2 Then
+                            If strInLine.Split("="c)(0).Trim <> "" Then
+                                If strInLine.Split("="c)(1).Trim <> "" Then
                                     ' Keys are matched without regard to case or surrounding spaces.
                                     ' Unknown keys are ignored.
-                                    Select Case mstrInLine.Split("="c)(0).ToUpper.Trim
+                                    Select Case strInLine.Split("="c)(0).ToUpper.Trim
                                         Case "BackGroundImage".ToUpper.Trim
                                             '背景圖片
-                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
+                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & strInLine.Split("="c)(1).Trim) = True Then
                                                 Me.BackgroundImage = Nothing '清空背景圖片
                                                 ' Paths are relative to the program's folder.
                                                 ' Image.FromFile keeps the file locked while the image
                                                 ' is in use.
-                                                Me.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
+                                                Me.BackgroundImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & strInLine.Split("="c)(1).Trim)
                                             End If
                                         Case "UnInstallProject".ToUpper.Trim
                                             '產品編號
-                                            If mstrInLine.Split("="c)(1).Trim.Substring(0, 1) <> "{" Then mstrProject &= "{"   '補上大括號
+                                            If strInLine.Split("="c)(1).Trim.Substring(0, 1) <> "{" Then mstrProject &= "{"   '補上大括號
                                             ' Values are appended, so a second UnInstallProject line
                                             ' is joined to the first. The joined text then fails the
                                             ' GUID check, and nothing is removed.
-                                            mstrProject &= mstrInLine.Split("="c)(1).Trim
-                                            If mstrInLine.Split("="c)(1).Trim.Substring(mstrInLine.Split("="c)(1).Trim.Length - 1, 1) <> "}" Then mstrProject &= "}"   '補上大括號
+                                            mstrProject &= strInLine.Split("="c)(1).Trim
+                                            If strInLine.Split("="c)(1).Trim.Substring(strInLine.Split("="c)(1).Trim.Length - 1, 1) <> "}" Then mstrProject &= "}"   '補上大括號
 
                                         Case "ProJectName".ToUpper.Trim
                                             '產品名稱
-                                            Me.lbl_BottomMsg.Text = mstrInLine.Split("="c)(1).Trim
+                                            Me.lbl_BottomMsg.Text = strInLine.Split("="c)(1).Trim
                                         Case "ConfirmInImage".ToUpper.Trim
                                             '確定移除按鍵_進去圖片(When Mouse in)
-                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
-                                                mobjConfirmInImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
+                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & strInLine.Split("="c)(1).Trim) = True Then
+                                                mobjConfirmInImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & strInLine.Split("="c)(1).Trim)
                                             End If
                                         Case "ConfirmOutImage".ToUpper.Trim
                                             '確定移除按鍵_離開圖片(When Mouse out)
-                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
-                                                mobjConfirmOutImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
+                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & strInLine.Split("="c)(1).Trim) = True Then
+                                                mobjConfirmOutImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & strInLine.Split("="c)(1).Trim)
                                             End If
                                         Case "ExitInImage".ToUpper.Trim
                                             '取消移除按鍵_進去圖片(When Mouse in)
-                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
-                                                mobjExitInImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
+                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & strInLine.Split("="c)(1).Trim) = True Then
+                                                mobjExitInImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & strInLine.Split("="c)(1).Trim)
                                             End If
                                         Case "ExitOutImage".ToUpper.Trim
                                             '取消移除按鍵_離開圖片(When Mouse out)
-                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim) = True Then
-                                                mobjExitOutImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & mstrInLine.Split("="c)(1).Trim)
+                                            If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\" & strInLine.Split("="c)(1).Trim) = True Then
+                                                mobjExitOutImage = Image.FromFile(My.Application.Info.DirectoryPath & "\" & strInLine.Split("="c)(1).Trim)
                                             End If
                                         Case "ConfirmText".ToUpper.Trim
-                                            Me.lbl_Confirm.Text = mstrInLine.Split("="c)(1).Trim
+                                            Me.lbl_Confirm.Text = strInLine.Split("="c)(1).Trim
                                         Case "ExitText".ToUpper.Trim
-                                            Me.lbl_Exit.Text = mstrInLine.Split("="c)(1).Trim
+                                            Me.lbl_Exit.Text = strInLine.Split("="c)(1).Trim
                                     End Select
                                 End If
                             End If
                         End If
-                    Loop Until mObjFileHandle.EndOfStream = True
+                    Loop Until objFileHandle.EndOfStream = True
                 End Using
             End If
 

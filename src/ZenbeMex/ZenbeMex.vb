@@ -5,7 +5,7 @@ Public Class ZenbeMex
     ''' service URL and the company ID, joined by Chr(1).
     ''' </summary>
     Private mstrCommand() As String = (Command() & Chr(1) & Chr(1)).Split(Chr(1))
-    Private mstrArgs As String = mstrCommand(0)
+    Private mstrCaller As String = mstrCommand(0)
     Private mstrUrl As String = mstrCommand(1)
     Private mstrCompID As String = mstrCommand(2)
     Private mobjService As System.ServiceProcess.ServiceController
@@ -151,16 +151,16 @@ Public Class ZenbeMex
             Me.Cursor = System.Windows.Forms.Cursors.Default
             System.Windows.Forms.MessageBox.Show("...線上更新檔案完成...", "Online Update", System.Windows.Forms.MessageBoxButtons.OK)
 
-            If mstrArgs.Trim <> "" Then
-                If System.IO.File.Exists(mstrArgs) Then
+            If mstrCaller.Trim <> "" Then
+                If System.IO.File.Exists(mstrCaller) Then
                     mobjService = New System.ServiceProcess.ServiceController("BelvoTro")
                     ' A service that is not installed (status 0) is not started.
                     If mintServiceStatus <> 0 Then mobjService.Start()
 
-                    If mstrArgs <> "" Then
+                    If mstrCaller <> "" Then
                         Dim pProcess As New System.Diagnostics.Process
 
-                        pProcess.StartInfo.FileName = mstrArgs
+                        pProcess.StartInfo.FileName = mstrCaller
                         pProcess.Start()
                     End If
                 End If
